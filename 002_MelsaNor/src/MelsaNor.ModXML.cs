@@ -1,0 +1,158 @@
+using System;
+using Microsoft.VisualBasic;
+using System.IO;
+using System.Text;
+using System.Windows.Forms;
+using System.Xml;
+using Microsoft.VisualBasic.CompilerServices;
+using System.Resources;
+
+namespace MelsaNor
+{
+    /// <summary>
+    /// Holds the program list as parallel arrays that are indexed from 1. Slot 0 is always left
+    /// empty.
+    /// </summary>
+    [StandardModule]
+    internal sealed class ModXML
+    {
+        //Program Info Array
+        public static string[] l_ProgramName; //Program Alias Name
+        public static string[] l_ProgramPath; //Program Installation Path
+        public static string[] l_ProgramAuto; //Program Status Autolaunch or Not
+        /// <summary>
+        /// Count of loaded programs and the highest used index of the arrays.
+        /// </summary>
+        public static int l_ProgramPos = 0; 
+
+        public static void LoadXML()
+        {
+            XmlTextReader Xmlreader = null;
+            bool p_Err;
+            string l_File =  ModGeneral.CurrDriveLetter + ModGeneral.CurrProgFolder + "\\ProgramInit.xml";
+            p_Err = false;
+
+            // Resetting to one empty slot means a missing or unreadable file yields an empty list.
+            l_ProgramPos = 0;
+            l_ProgramName = new string[l_ProgramPos + 1];
+            l_ProgramPath = new string[l_ProgramPos + 1];
+            l_ProgramAuto = new string[l_ProgramPos + 1];
+
+            if (ModGeneral.FileExists(l_File) == true)
+            {
+
+                try
+                {
+
+                    Xmlreader = new XmlTextReader(l_File);   
+                    Xmlreader.WhitespaceHandling = WhitespaceHandling.None;
+                    // The two reads skip the XML declaration and the root element, so the loop
+                    // starts at the first Program.
+                    Xmlreader.Read();
+                    Xmlreader.Read();
+
+                    while (Xmlreader.EOF == false)
+                    {
+                        Application.DoEvents();
+                        Xmlreader.Read();
+                        // Stops at the first node that is not a start element, such as the closing
+                        // root tag.
+                        if (!Xmlreader.IsStartElement())
+                        {
+                            break;
+                        }
+
+                        string l_ProgAuto;
+                        string l_ProgFallName = Xmlreader.GetAttribute("Name");
+                        Xmlreader.Read();
+
+                        string l_ProgFullPath = "";
+                        // ProgramPath must come before AutoLaunch. Any other order or an extra
+                        // element throws and ends loading.
+                        l_ProgFullPath = Xmlreader.ReadElementString("ProgramPath");
+                        l_ProgAuto = "0";
+                        l_ProgAuto = Xmlreader.ReadElementString("AutoLaunch");
+                        
+                        l_ProgFullPath = Strings.Trim(l_ProgFullPath);
+
+                        // Ensures a trailing backslash so the info file name can be appended
+                        // directly. For example, "Apps\Foo" becomes "Apps\Foo\".
+                        if (StringType.StrCmp(Strings.Right(l_ProgFullPath, 1), "\\", false) != 0)
+                             l_ProgFullPath = l_ProgFullPath + "\\";
+
+                        // Only programs whose ProgramInfo.xml exists on the current drive are
+                        // kept. Others are dropped and vanish on the next save.
+                        if (ModGeneral.FileExists( ModGeneral.CurrDriveLetter + l_ProgFullPath + "ProgramInfo.xml") == true) {
+                            l_ProgramPos = l_ProgramPos + 1;
+                            
+                            l_ProgramName = (string[])Utils.CopyArray((Array)l_ProgramName, new string[l_ProgramPos + 1]);
+                            l_ProgramPath = (string[])Utils.CopyArray((Array)l_ProgramPath, new string[l_ProgramPos + 1]);
+                            l_ProgramAuto = (string[])Utils.CopyArray((Array)l_ProgramAuto, new string[l_ProgramPos + 1]);
+                            
+                            l_ProgramName[l_ProgramPos] = l_ProgFallName;
+                            l_ProgramPath[l_ProgramPos] = l_ProgFullPath;
+                            l_ProgramAuto[l_ProgramPos] = l_ProgAuto;
+                        }
+
+                    }
+                    
+                }
+                catch (System.Exception excep)
+                {
+                    ProjectData.SetProjectError(excep);
+                    System.Exception ex = excep;
+                    // Entries read before the error stay in the arrays.
+                    p_Err = true;
+
+                    ProjectData.ClearProjectError();
+                }
+
+                Xmlreader.Close();
+            }
+
+            Application.DoEvents();
+        }
+
+        /// <summary>
+        /// Rewrites ProgramInit.xml from the arrays in the layout LoadXML expects. With no programs
+        /// nothing is written, so the old file stays as it was.
+        /// </summary>
+        public static void WriteXML()
+        {
+
+            if (l_ProgramPos > 0)
+            {
+                XmlTextWriter myXmlTextWriter = new XmlTextWriter( ModGeneral.CurrDriveLetter + ModGeneral.CurrProgFolder + "\\ProgramInit.xml", new UTF8Encoding());
+
+                myXmlTextWriter.Formatting = Formatting.Indented;
+                myXmlTextWriter.Indentation = 4;
+
+                myXmlTextWriter.WriteStartDocument();
+
+                myXmlTextWriter.WriteStartElement("Programs");
+
+                int i;
+                var loopTo = l_ProgramPos;
+
+                for (i = 1; i <= loopTo; i++)
+                {
+                    Application.DoEvents();
+                    myXmlTextWriter.WriteStartElement("Program");
+
+                    myXmlTextWriter.WriteAttributeString("Name", l_ProgramName[i]);
+
+                    myXmlTextWriter.WriteElementString("ProgramPath", l_ProgramPath[i]);
+                    myXmlTextWriter.WriteElementString("AutoLaunch", l_ProgramAuto[i]);
+
+                    myXmlTextWriter.WriteEndElement();
+
+                }
+
+                myXmlTextWriter.WriteEndDocument();
+                myXmlTextWriter.Close();
+            }
+
+        }
+
+    }
+}
