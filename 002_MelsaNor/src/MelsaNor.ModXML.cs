@@ -14,7 +14,7 @@ namespace MelsaNor
     /// empty.
     /// </summary>
     [StandardModule]
-    internal sealed class ModXML
+    public sealed class ModXML
     {
         //Program Info Array
         public static string[] l_ProgramName; //Program Alias Name

@@ -7,7 +7,7 @@ using Microsoft.VisualBasic.CompilerServices;
 namespace MelsaNor
 {
     [StandardModule]
-    internal sealed class modLoadExeRes
+    public sealed class modLoadExeRes
     {
         public static ResXResourceReader ResLangfile;
 
