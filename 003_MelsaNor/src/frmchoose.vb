@@ -674,13 +674,13 @@ L0:
 
     ''' <summary>
     ''' Compares a case-insensitive prefix as long as WINDIR. For example, "C:\WINDOWS" is 10
-    ''' characters, so "c:\windows\temp\x" matches.
+    ''' characters, so "c:\windows\temp\x" matches. Without WINDIR (Mono) nothing matches.
     ''' </summary>
     Private Function IsWindowFolder(ByVal FileName As String) As Boolean
         Dim pos As Integer
 
         pos = Len(UCase(System.Environment.GetEnvironmentVariable("WINDIR")))
-        If UCase(System.Environment.GetEnvironmentVariable("WINDIR")) = Microsoft.VisualBasic.Left(UCase(FileName), pos) Then
+        If pos > 0 And UCase(System.Environment.GetEnvironmentVariable("WINDIR")) = Microsoft.VisualBasic.Left(UCase(FileName), pos) Then
             Return (True)
         End If
         Return (False)
@@ -693,7 +693,7 @@ L0:
         Dim pos As Integer
 
         pos = Len(UCase(System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)))
-        If UCase(System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)) = Microsoft.VisualBasic.Left(UCase(FileName), pos) Then
+        If pos > 0 And UCase(System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)) = Microsoft.VisualBasic.Left(UCase(FileName), pos) Then
             Return (True)
         End If
         Return (False)

@@ -28,7 +28,6 @@ Module ModGeneral
     Public DEFAULT_FONTSIZE_8 As Integer = 8
     Public DEFAULT_FONTSIZE_9 As Integer = 9
 
-    Public szLangid As String
     Public ll_Handle_Lic As Integer
     Private frmProgress As New frmProgress
 
@@ -37,7 +36,6 @@ Module ModGeneral
 
     Public szCharset As String
     Private AddFolder_Path As String = ""
-    Public ll_HandleA As Integer
     Public szUserName As String
     Public mypass As String
     Public boolTrial As Boolean
@@ -537,14 +535,14 @@ Module ModGeneral
     End Function
 
     ''' <summary>
-    ''' Case-insensitive prefix match against the Program Files path.
+    ''' Case-insensitive prefix match against the Program Files path; none where the host has none.
     ''' </summary>
     Function IsProgramFolder(ByVal FileName As String) As Boolean
 
         Dim lSpecialfolder As New Integer
         lSpecialfolder = Len(UCase(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)))
 
-        If UCase(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)) = Left(UCase(FileName), lSpecialfolder) Then
+        If lSpecialfolder > 0 And UCase(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)) = Left(UCase(FileName), lSpecialfolder) Then
             IsProgramFolder = True
         Else
             IsProgramFolder = False
@@ -552,14 +550,14 @@ Module ModGeneral
 
     End Function
     ''' <summary>
-    ''' Case-insensitive prefix match against the WINDIR folder.
+    ''' Case-insensitive prefix match against the WINDIR folder; none where the host has none.
     ''' </summary>
     Function IsWindowFolder(ByVal FileName As String) As Boolean
 
         Dim lSpecialfolder As New Integer
         lSpecialfolder = Len(UCase(Environment.GetEnvironmentVariable("WINDIR")))
 
-        If UCase(Environment.GetEnvironmentVariable("WINDIR")) = Left(UCase(FileName), lSpecialfolder) Then
+        If lSpecialfolder > 0 And UCase(Environment.GetEnvironmentVariable("WINDIR")) = Left(UCase(FileName), lSpecialfolder) Then
             IsWindowFolder = True
         Else
             IsWindowFolder = False

@@ -4,9 +4,10 @@ Public Class frmShredProgress
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Stopping the timer for the tick keeps DoEvents from re-entering this handler.
         Timer1.Enabled = False
-        ' Shredding has finished, so closing here ends the dialog thread.
+        ' Shredding has finished, so closing here ends the dialog thread. Setting DialogResult
+        ' ends ShowDialog under Mono too, where Close alone leaves it waiting.
         If boolProgress = True Then
-            Close()
+            DialogResult = DialogResult.OK
             Exit Sub
         End If
         System.Windows.Forms.Application.DoEvents()
