@@ -165,14 +165,17 @@ L0:
         If nAns = vbNo Then Exit Sub
 
         'display notice dialog
-        thnotice = New System.Threading.Thread(AddressOf ShowFrmNotice)
+        thnotice = New System.Threading.Thread(AddressOf ShowFrmShredProgress)
         ' The notice runs on its own thread so that it stays up while shredding continues on this
         ' one.
+        boolProgress = False
         thnotice.Start()
 
         Application.DoEvents()
 
         '//shred
+        ' Failures of an earlier shred are not this one's.
+        lvFail.Items.Clear()
         If lvFile.Items.Count > 0 Then
 
             ' Walks the list backward because items are removed by index as they succeed. A
@@ -307,7 +310,8 @@ ShredDone:
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
-        Application.Exit()
+        ' Closing the window runs frmchoose_Closed, which Application.Exit skips under Mono.
+        Close()
     End Sub
 
     Private Sub mnuAddFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAddFile.Click

@@ -87,17 +87,7 @@ Module ModGeneral
                     Exit Sub
                 End If
 
-                ' The owner name is read from a fixed folder on the drive this program runs from;
-                ' a blank or missing name falls back to "User".
-                FullPath = Left(AppDomain.CurrentDomain.BaseDirectory, 1) & ":\MelsaNor Programs\MelsaNorProgram\Bin\OwnerInfo.ini"
-                If FileExists(FullPath) Then
-                    szUserName = ModIniFile.ReadINI("OwnerInfo", "Name", "", FullPath)
-                Else
-                    szUserName = "User"
-                End If
-                If Trim(szUserName) = "" Then
-                    szUserName = "User"
-                End If
+                szUserName = GetOwnerName()
 
                 boolTrial = True
                 With frmProgress
@@ -150,6 +140,22 @@ Module ModGeneral
         End Try
     End Sub
 
+
+    ''' <summary>
+    ''' The owner name is read from a fixed folder on the drive this program runs from; a blank or
+    ''' missing name falls back to "User".
+    ''' </summary>
+    Public Function GetOwnerName() As String
+        Dim FullPath As String = Left(AppDomain.CurrentDomain.BaseDirectory, 1) & ":\MelsaNor Programs\MelsaNorProgram\Bin\OwnerInfo.ini"
+        If FileExists(FullPath) Then
+            GetOwnerName = ModIniFile.ReadINI("OwnerInfo", "Name", "", FullPath)
+        Else
+            GetOwnerName = "User"
+        End If
+        If Trim(GetOwnerName) = "" Then
+            GetOwnerName = "User"
+        End If
+    End Function
 
     ''' <summary>
     ''' When the resource lookup fails, the error message is shown and Nothing is returned.
@@ -430,10 +436,10 @@ Module ModGeneral
 
     ''' <summary>
     ''' ShowDialog runs a message loop on this thread, so the bar keeps moving while the main thread
-    ''' wipes.
+    ''' wipes. The caller clears boolProgress before it starts the thread, so that a wipe that ends
+    ''' before the dialog loads still closes it.
     ''' </summary>
     Public Sub ShowFrmShredProgress()
-        boolProgress = False
         frmShredProgressNew = New frmShredProgress()
         frmShredProgressNew.ShowDialog()
         frmShredProgressNew.Refresh()

@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.IO
 
 Module ModIniFile
@@ -44,5 +45,36 @@ Module ModIniFile
             End If
         Next
     End Function
+
+    ''' <summary>
+    ''' Sets Key in [Section] of an ini file, adding the key, the section or the file as needed.
+    ''' </summary>
+    Public Sub WriteINI(ByVal Section As String, ByVal KeyName As String, ByVal Value As String, ByVal FileName As String)
+        Dim lines As New List(Of String)
+        Dim szSection As String = ""
+        Dim iSection As Integer = -1
+        Dim i As Integer
+
+        If FileExists(FileName) Then lines.AddRange(File.ReadAllLines(FileName))
+        For i = 0 To lines.Count - 1
+            Dim szLine As String = Trim(lines(i))
+            If Left(szLine, 1) = "[" And Right(szLine, 1) = "]" Then
+                szSection = Mid(szLine, 2, Len(szLine) - 2)
+                If StrComp(szSection, Section, CompareMethod.Text) = 0 Then iSection = i
+            ElseIf iSection >= 0 And StrComp(szSection, Section, CompareMethod.Text) = 0 And InStr(szLine, "=") > 0 Then
+                If StrComp(Trim(Left(szLine, InStr(szLine, "=") - 1)), KeyName, CompareMethod.Text) = 0 Then
+                    lines(i) = KeyName & "=" & Value
+                    File.WriteAllLines(FileName, lines)
+                    Exit Sub
+                End If
+            End If
+        Next
+        If iSection < 0 Then
+            lines.Add("[" & Section & "]")
+            iSection = lines.Count - 1
+        End If
+        lines.Insert(iSection + 1, KeyName & "=" & Value)
+        File.WriteAllLines(FileName, lines)
+    End Sub
 
 End Module

@@ -52,6 +52,7 @@ End Module
 
 Public Class clsLicense
     Private m_Activated As Boolean
+    Private m_Key As String = ""
 
     Public ReadOnly Property Activated() As Boolean
         Get
@@ -59,10 +60,17 @@ Public Class clsLicense
         End Get
     End Property
 
+    Public ReadOnly Property Key() As String
+        Get
+            Return m_Key
+        End Get
+    End Property
+
     ''' <summary>
     ''' Called only when the licence server has accepted the key.
     ''' </summary>
-    Friend Sub Activate()
+    Friend Sub Activate(ByVal szKey As String)
+        m_Key = szKey
         m_Activated = True
     End Sub
 End Class

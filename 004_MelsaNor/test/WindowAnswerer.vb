@@ -2,7 +2,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Answers the message boxes and modal dialogs of this thread as a user would, one answer each
-''' from the list: a DialogResult name for a message box, a button name for a dialog. Keeps
+''' from the list: a DialogResult name for a message box, a button name for a dialog, "type:" and
+''' a name for a file dialog, "folder" for a folder dialog's top folder. Keeps
 ''' "caption|text" of each message box and "form name|label texts" of each dialog.
 ''' </summary>
 Public Class WindowAnswerer
@@ -44,10 +45,21 @@ Public Class WindowAnswerer
         End If
         Seen.Add(shown)
         If Echo Then Console.WriteLine(shown)
+        If answer.StartsWith("type:") Then
+            ' A file dialog: the name typed, then Open.
+            frm.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = answer.Substring(5)
+            answer = "Open"
+        ElseIf answer = "folder" Then
+            ' A folder dialog: its top folder picked, then OK.
+            Dim tree As TreeView = frm.Controls.OfType(Of TreeView)().First()
+            tree.SelectedNode = tree.Nodes(0)
+            answer = "OK"
+        End If
         If textField IsNot Nothing OrElse answer = "Cancel" Then
             frm.DialogResult = CType([Enum].Parse(GetType(DialogResult), answer), DialogResult)
         Else
-            CType(frm.Controls.Find(answer, True)(0), Button).PerformClick()
+            ' A button by its name or, in the host's dialogs, by its text.
+            frm.Controls.Find(answer, True).Concat(frm.Controls.OfType(Of Button)().Where(Function(b) b.Text = answer)).OfType(Of Button)().First().PerformClick()
         End If
     End Sub
 End Class
