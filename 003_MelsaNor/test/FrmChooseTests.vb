@@ -67,6 +67,16 @@ Public Class FrmChooseTests
         Next
     End Sub
 
+    ' Starts the stand-ins of stubs/, the update server knowing newest as the newest version.
+    Private Function StartStandIns(ByVal newest As String) As Process
+        Dim psi As New ProcessStartInfo("mono", "StandIns.exe " & newest)
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Dim standIns As Process = Process.Start(psi)
+        Assert.Equal("listening", standIns.StandardOutput.ReadLine())
+        Return standIns
+    End Function
+
     Private Function NewFile(ByVal size As Integer) As String
         Dim name As String = Path.Combine(Path.GetTempPath(), "shred" & Guid.NewGuid().ToString("N") & ".txt")
         File.WriteAllBytes(name, New Byte(size - 1) {})
@@ -240,14 +250,44 @@ Public Class FrmChooseTests
     End Sub
 
     <Fact>
-    Public Sub EnterLicenseKeyOpensTheSignInAndChecksTheDrive()
+    Public Sub EnterLicenseKeyChecksTheDriveAndTheServerRefusesTheKey()
         If InOwnProcess() Then Return
+        Dim standIns As Process = StartStandIns("1.0.0")
         RunWindow(
             Sub(frm)
                 frm.mnuLicenseEnter.PerformClick()
-                Assert.Single(Application.OpenForms.OfType(Of frmSignIn)())
-            End Sub, "OK")
-        Assert.Equal({"Error|my.shredder is licensed to its USB drive. Please run it from that drive."}, answerer.Seen)
+                Dim signIn As frmSignIn = Application.OpenForms.OfType(Of frmSignIn)().Single()
+                signIn.txtKey.Text = "ABCD-1234"
+                signIn.cmdOK.PerformClick()
+            End Sub, "OK", "OK")
+        standIns.Kill()
+        Assert.Contains("/activate appid=MS&key=ABCD-1234", standIns.StandardOutput.ReadToEnd())
+        Assert.Equal({"Error|my.shredder is licensed to its USB drive. Please run it from that drive.",
+                      "Error|The license server did not accept this license key."}, answerer.Seen)
+        Assert.False(myLicense.Activated)
+    End Sub
+
+    <Fact>
+    Public Sub CheckForUpdatesAsksTheUpdateServer()
+        If InOwnProcess() Then Return
+        Dim check As Action(Of frmchoose) = Sub(frm) frm.mnuHelpCheck.PerformClick()
+        Dim standIns As Process = StartStandIns("1.0.0")
+        RunWindow(check, "OK")
+        standIns.Kill()
+        Assert.Equal({"my.shredder|You have the latest version of my.shredder."}, answerer.Seen)
+
+        standIns = StartStandIns("1.0.1")
+        RunWindow(
+            Sub(frm)
+                frm.mnuHelpCheck.PerformClick()
+                Dim update As frmcheckupdate = Application.OpenForms.OfType(Of frmcheckupdate)().Single()
+                Assert.Equal("A newer version of my.shredder is available. Download it from the website:", update.lbdesc.Text)
+                Assert.Equal("http://127.0.0.1:8731/", update.lburl.Text)
+            End Sub)
+        standIns.Kill()
+
+        RunWindow(check, "OK")
+        Assert.Equal({"Error|Failure connecting to internet or webserver. HTTP response code: "}, answerer.Seen)
     End Sub
 
 End Class
