@@ -38,8 +38,8 @@ Module Module1
             If fi.Exists Then
                 Dim CurrentUser As RegistryKey = Microsoft.Win32.Registry.CurrentUser
                 Dim regRun As  _
-                  RegistryKey = CurrentUser.OpenSubKey( _
-                      "Software\Microsoft\Windows\CurrentVersion\Run", True)
+                  RegistryKey = CurrentUser.CreateSubKey( _
+                      "Software\Microsoft\Windows\CurrentVersion\Run")
                 ' The value name is fixed, so rerunning overwrites this entry.
                 regRun.SetValue("STChkMyShredderLic", sCheckLic)
             End If

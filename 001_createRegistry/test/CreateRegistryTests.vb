@@ -6,10 +6,8 @@ Public Class CreateRegistryTests
     ' Runs createRegistry.exe under mono from a copy laid out as bin/setup/ with the given programs
     ' one folder above.
     Private Function RunFromSetup(ByVal ParamArray programs() As String) As String
-        ' The host's Run key, which a fresh Mono registry lacks; earlier values are cleared.
-        Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(RunKey)
-            key.DeleteValue("STChkMyShredderLic", False)
-        End Using
+        ' Removed, as on a new profile, whose Mono registry lacks the Run key.
+        Registry.CurrentUser.DeleteSubKeyTree(RunKey, False)
         Registry.LocalMachine.DeleteSubKeyTree("Software\MelsaNorRC", False)
         Dim root As String = Path.Combine(Path.GetTempPath(), "creg" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(root, "setup"))

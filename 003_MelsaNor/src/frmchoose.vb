@@ -91,8 +91,8 @@ L0:
     Private Sub btnShred_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShred.Click
         Dim szfilelist() As String
         Dim i As Short
-        Dim nFileSize As Integer
-        Dim nTotalSize As Integer
+        Dim nFileSize As Long
+        Dim nTotalSize As Long
         Dim nAns As Integer
         Dim thnotice As System.Threading.Thread
         Dim item As System.Windows.Forms.ListViewItem
@@ -135,7 +135,6 @@ L0:
         If boolTrial = True Then
 
             If lvFile.Items.Count > 0 Then
-                For Each item In lvFile.Items
                     For i = lvFile.Items.Count To 1 Step -1
                         nFileSize = 0
                         If FileExists(lvFile.Items.Item(i - 1).Text) Then
@@ -146,7 +145,6 @@ L0:
 
                         nTotalSize = nTotalSize + nFileSize
                     Next i
-                Next
 
 
             End If
@@ -197,7 +195,7 @@ L0:
                     End If
                 ElseIf FolderExists(filename) Then
                     ReDim Preserve szfilelist(0)
-                    RecurseDir(filename)
+                    ModGeneral.RecurseDir(filename)
                     ' The folder entry is removed once RecurseDir returns; its result is not
                     ' checked.
                     lvFile.Items.Item(i - 1).Remove()

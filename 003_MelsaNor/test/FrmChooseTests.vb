@@ -18,9 +18,11 @@ Public Class FrmChooseTests
         psi.RedirectStandardOutput = True
         psi.EnvironmentVariables("DRIVER_TEST") = test
         Using proc As Process = Process.Start(psi)
-            Dim output As String = proc.StandardOutput.ReadToEnd()
-            Assert.True(proc.WaitForExit(120000), test & " did not end")
-            Assert.True(proc.ExitCode = 0, output)
+            Dim output As Threading.Tasks.Task(Of String) = proc.StandardOutput.ReadToEndAsync()
+            Dim ended As Boolean = proc.WaitForExit(120000)
+            If Not ended Then proc.Kill()
+            Assert.True(ended, test & " did not end")
+            Assert.True(proc.ExitCode = 0, output.Result)
         End Using
         Return True
     End Function
@@ -77,9 +79,12 @@ Public Class FrmChooseTests
         Return standIns
     End Function
 
-    Private Function NewFile(ByVal size As Integer) As String
+    ' A file of size zero bytes, sparse where the file system allows.
+    Private Function NewFile(ByVal size As Long) As String
         Dim name As String = Path.Combine(Path.GetTempPath(), "shred" & Guid.NewGuid().ToString("N") & ".txt")
-        File.WriteAllBytes(name, New Byte(size - 1) {})
+        Using stream As New FileStream(name, FileMode.CreateNew)
+            stream.SetLength(size)
+        End Using
         Return name
     End Function
 
@@ -145,19 +150,26 @@ Public Class FrmChooseTests
         Directory.CreateDirectory(Path.Combine(folder, "sub"))
         File.WriteAllText(Path.Combine(folder, "sub", "b.txt"), "secret")
         Dim holder As New FileStream(locked, FileMode.Open, FileAccess.Read, FileShare.None)
+        ' A folder that cannot be deleted, as its file is held open.
+        Dim heldDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "helddir" & Guid.NewGuid().ToString("N"))).FullName
+        File.WriteAllText(Path.Combine(heldDir, "c.txt"), "secret")
+        Dim heldDirHolder As New FileStream(Path.Combine(heldDir, "held.txt"), FileMode.Create, FileAccess.ReadWrite, FileShare.None)
         RunWindow(
             Sub(frm)
-                Drop(frm, file1, folder, locked)
+                Drop(frm, file1, folder, heldDir, locked)
                 frm.btnShred.PerformClick()
                 Assert.Equal({locked}, Listed(frm))
+                Assert.False(File.Exists(Path.Combine(heldDir, "c.txt")))
                 Assert.Equal(Color.Red, frm.lvFile.ForeColor)
                 holder.Close()
                 frm.mnuShred.PerformClick()
                 Assert.Empty(Listed(frm))
-            End Sub, "cmdContinue", "Yes", "OK", "cmdContinue", "Yes", "OK")
+            End Sub, "cmdContinue", "Yes", "OK", "OK", "cmdContinue", "Yes", "OK")
+        heldDirHolder.Close()
         Assert.Equal({
             "frmShowTrialRightClick|This is a trial version of my.shredder. You have 30 day(s) left in your trial.",
             "Confirm Shred|The selected file(s)/folder(s) will be shredded and cannot be recovered. Do you want to continue?",
+            "myshredder|Directory not empty",
             "Shred Failed|Some file(s)/folder(s) could not be shredded. They are listed in red.",
             "frmShowTrialRightClick|This is a trial version of my.shredder. You have 30 day(s) left in your trial.",
             "Confirm Shred|The selected file(s)/folder(s) will be shredded and cannot be recovered. Do you want to continue?",
@@ -168,7 +180,9 @@ Public Class FrmChooseTests
     <Fact>
     Public Sub ShredRefusesProtectedNamesAndOverOneMegabyteInTrial()
         If InOwnProcess() Then Return
-        Dim big As String = NewFile(1048577)
+        ' 2 GB, beyond an Integer; then two files under 1 MB in total, which go on to the confirmation.
+        Dim big As String = NewFile(2147483648L)
+        Dim small1 As String = NewFile(300000), small2 As String = NewFile(300000)
         RunWindow(
             Sub(frm)
                 Drop(frm, "/a/Windows/x.txt")
@@ -177,10 +191,15 @@ Public Class FrmChooseTests
                 Drop(frm, big)
                 frm.btnShred.PerformClick()
                 Assert.Equal({big}, Listed(frm))
-            End Sub, "cmdContinue", "OK", "cmdContinue", "OK")
+                frm.lvFile.Items.Clear()
+                Drop(frm, small1, small2)
+                frm.btnShred.PerformClick()
+            End Sub, "cmdContinue", "OK", "cmdContinue", "OK", "cmdContinue", "No")
         Assert.Equal("Warning|/a/Windows/x.txt is a protected system or program location and cannot be shredded.", answerer.Seen(1))
         Assert.Equal("Trial Version|This trial version can only shred file(s)/folder(s) up to 1 MB in total.", answerer.Seen(3))
+        Assert.StartsWith("Confirm Shred|", answerer.Seen(5))
         Assert.True(File.Exists(big))
+        File.Delete(big)
     End Sub
 
     <Fact>

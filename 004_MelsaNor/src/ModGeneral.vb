@@ -94,6 +94,7 @@ Module ModGeneral
                     .TopMost = True
                     .Show()
                     .Refresh()
+                    Application.DoEvents()
                 End With
                 ' Keeps the splash form visible for two seconds before continuing.
                 System.Threading.Thread.Sleep(2000)
@@ -505,8 +506,8 @@ Module ModGeneral
         Dim szData() As String
         Dim lData As Long
         Dim pData As Long
-        Dim iSize As Integer
-        Dim TotalInputSize As Integer
+        Dim iSize As Long
+        Dim TotalInputSize As Long
 
         overLimitSize = False
 

@@ -34,9 +34,12 @@ Public Class ModGeneralTests
         End Using
     End Function
 
-    Private Function NewFile(ByVal size As Integer) As String
+    ' A file of size zero bytes, sparse where the file system allows.
+    Private Function NewFile(ByVal size As Long) As String
         Dim name As String = Path.Combine(Path.GetTempPath(), "shred" & Guid.NewGuid().ToString("N") & ".txt")
-        File.WriteAllBytes(name, New Byte(size - 1) {})
+        Using stream As New FileStream(name, FileMode.CreateNew)
+            stream.SetLength(size)
+        End Using
         Return name
     End Function
 
@@ -74,11 +77,13 @@ Public Class ModGeneralTests
     <Fact>
     Public Sub TrialRefusesInputsOverOneMegabyte()
         SetTrialDaysUsed(0)
-        Dim big As String = NewFile(1048577)
+        ' 2 GB, beyond an Integer.
+        Dim big As String = NewFile(2147483648L)
         Dim seen() As String = RunShredder("cmdContinue,OK", True, big)
         Assert.Equal("Info|This trial version has a limitation of file(s)/folder(s) size under 1MB.", seen.Last())
         Assert.Equal(2, seen.Length)
         Assert.True(File.Exists(big))
+        File.Delete(big)
     End Sub
 
     <Fact>

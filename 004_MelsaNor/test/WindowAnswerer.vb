@@ -10,6 +10,7 @@ Public Class WindowAnswerer
     Public ReadOnly Seen As New List(Of String)
     Public Echo As Boolean
     Private ReadOnly answers As Queue(Of String)
+    Private waited As Integer
     Private WithEvents Timer1 As New Timer With {.Interval = 100}
 
     Public Sub New(ByVal ParamArray answers() As String)
@@ -24,8 +25,14 @@ Public Class WindowAnswerer
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
         Timer1.Stop()
         Dim forms As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-        ' As a user would, waits while another thread's window, such as the progress dialog, is up.
-        If forms.Any(Function(f) f.InvokeRequired AndAlso f.Visible) Then forms.Clear()
+        ' As a user would, waits up to two seconds while another thread's window, such as the
+        ' progress dialog, is up.
+        If forms.Any(Function(f) f.InvokeRequired AndAlso f.Visible) AndAlso waited < 20 Then
+            waited += 1
+            forms.Clear()
+        Else
+            waited = 0
+        End If
         For Each frm As Form In forms
             If frm.Modal AndAlso frm.Visible AndAlso Not frm.InvokeRequired AndAlso frm.DialogResult = DialogResult.None Then
                 Answer(frm)
