@@ -79,15 +79,6 @@ Public Class FrmChooseTests
         Return standIns
     End Function
 
-    ' A file of size zero bytes, sparse where the file system allows.
-    Private Function NewFile(ByVal size As Long) As String
-        Dim name As String = Path.Combine(Path.GetTempPath(), "shred" & Guid.NewGuid().ToString("N") & ".txt")
-        Using stream As New FileStream(name, FileMode.CreateNew)
-            stream.SetLength(size)
-        End Using
-        Return name
-    End Function
-
     <Fact>
     Public Sub StartShowsTheLanguageFileCaptionsAsTrialAndExitClosesTheFiles()
         If InOwnProcess() Then Return

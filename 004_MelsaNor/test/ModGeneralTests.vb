@@ -34,15 +34,6 @@ Public Class ModGeneralTests
         End Using
     End Function
 
-    ' A file of size zero bytes, sparse where the file system allows.
-    Private Function NewFile(ByVal size As Long) As String
-        Dim name As String = Path.Combine(Path.GetTempPath(), "shred" & Guid.NewGuid().ToString("N") & ".txt")
-        Using stream As New FileStream(name, FileMode.CreateNew)
-            stream.SetLength(size)
-        End Using
-        Return name
-    End Function
-
     <Fact>
     Public Sub StartedWithoutPathsShowsMessage519()
         Assert.Equal({"Error|No file or folder was given to shred."}, RunShredder("OK", True))
