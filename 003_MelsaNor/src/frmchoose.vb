@@ -242,17 +242,20 @@ ShredDone:
             .Multiselect = True
             If .ShowDialog() = DialogResult.OK Then
                 For Each filename In .FileNames
-                    ' A protected path ends the whole selection; files already added from it stay.
+                    ' A protected path or a refused name ends the whole selection; files already
+                    ' added from it stay.
                     If IsWindowFolder(filename) Or IsProgramFolder(filename) Then
                         MsgBox(LoadAString(516), vbExclamation + vbOKOnly, "Warning")
                         Exit Sub
                     ElseIf FileExists(filename) Then
                         If InStr(1, filename, "?", CompareMethod.Text) <> 0 Or Not verify_file(filename) Then
                             MsgBox(LoadAString(515), vbExclamation + vbOKOnly, LoadAString(300))
+                            Exit Sub
                         End If
                     Else
                         If InStr(1, filename, "?", CompareMethod.Text) <> 0 Then
                             MsgBox(LoadAString(515), vbExclamation + vbOKOnly, LoadAString(300))
+                            Exit Sub
                         End If
                     End If
                     ' A duplicate ends the selection, so the remaining chosen files are not added.
@@ -279,10 +282,12 @@ ShredDone:
                 ElseIf FileExists(.SelectedPath) Then
                     If InStr(1, .SelectedPath, "?", CompareMethod.Text) <> 0 Or Not verify_file(.SelectedPath) Then
                         MsgBox(LoadAString(515), vbExclamation + vbOKOnly, LoadAString(300))
+                        Exit Sub
                     End If
                 Else
                     If InStr(1, .SelectedPath, "?", CompareMethod.Text) <> 0 Then
                         MsgBox(LoadAString(515), vbExclamation + vbOKOnly, LoadAString(300))
+                        Exit Sub
                     End If
                 End If
                 If FoundItem(.SelectedPath) = True Then Exit Sub
@@ -346,23 +351,28 @@ ShredDone:
     ''' <summary>
     ''' Works depth first: every subfolder is emptied and removed before this folder's own files are
     ''' wiped. The folder itself is deleted last. DirectoryInfo.Delete() without the recursive flag
-    ''' throws IOException if anything is still inside, and it is not caught here.
+    ''' throws IOException if anything is still inside, such as a file that could not be wiped; the
+    ''' error is shown.
     ''' </summary>
     Private Sub RecurseDir(ByVal path As String)
 
         Dim subDir As String
         Dim aFile As String
 
-        For Each subDir In System.IO.Directory.GetDirectories(path)
-            RecurseDir(subDir)
-        Next
-        For Each aFile In System.IO.Directory.GetFiles(path)
-            STWipe(aFile)
-        Next
+        Try
+            For Each subDir In System.IO.Directory.GetDirectories(path)
+                RecurseDir(subDir)
+            Next
+            For Each aFile In System.IO.Directory.GetFiles(path)
+                STWipe(aFile)
+            Next
 
 
-        Dim fis As New System.IO.DirectoryInfo(path)
-        fis.Delete()
+            Dim fis As New System.IO.DirectoryInfo(path)
+            fis.Delete()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
     End Sub
     ''' <summary>
     ''' Each resource string replaces the designer text only when it is not blank. Any exception

@@ -109,13 +109,17 @@ Public Class FrmChooseTests
                     Drop(frm, file1, file1)
                     frm.cmdAddFile.PerformClick()
                     frm.mnuAddFolder.PerformClick()
+                    ' A name with "?" is refused and not listed.
+                    Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Directory.CreateDirectory(desktop & "?").FullName)
+                    frm.cmdAddFolder.PerformClick()
                     Drop(frm, Path.Combine(windir, "system.ini"))
                     Assert.Equal({file1, desktop}, Listed(frm))
-                End Sub, "type:" & file1, "folder", "OK")
+                End Sub, "type:" & file1, "folder", "folder", "OK", "OK")
         Finally
             Environment.SetEnvironmentVariable("WINDIR", Nothing)
         End Try
-        Assert.Equal({"Warning|%filename is a protected system or program location and cannot be shredded."}, answerer.Seen.Skip(2))
+        Assert.Equal({"Warning|The name is not valid and cannot be listed.",
+                      "Warning|%filename is a protected system or program location and cannot be shredded."}, answerer.Seen.Skip(3))
     End Sub
 
     <Fact>
