@@ -134,10 +134,11 @@ Module ModGeneral
                 End If
             End If
         Catch ex As Exception
-            ' Any failure releases the license and library handles loaded earlier.
+            ' Any failure releases the license and library handles loaded earlier, and is shown.
             KillLicense()
             KillLibraryA()
             frmProgress.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -495,7 +496,9 @@ Module ModGeneral
             System.Windows.Forms.Application.Exit()
 
         Catch ex As Exception
-
+            ' The progress dialog is closed and the error shown.
+            boolProgress = True
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
