@@ -28,8 +28,10 @@ Module Module1
             fi = New FileInfo(sShredder)
             If fi.Exists Then
                 RegKey = Registry.LocalMachine.CreateSubKey("Software\MelsaNorRC")
+                RegKey.Close()
                 RegKey = Registry.LocalMachine.OpenSubKey("Software\MelsaNorRC", True)
                 RegKey.SetValue("ShredFile", sShredder)
+                RegKey.Close()
             End If
 
             'vamos adicionar o STChkMyShredderLic ao registry de arranque automatico
@@ -42,6 +44,7 @@ Module Module1
                       "Software\Microsoft\Windows\CurrentVersion\Run")
                 ' The value name is fixed, so rerunning overwrites this entry.
                 regRun.SetValue("STChkMyShredderLic", sCheckLic)
+                regRun.Close()
             End If
 
         Catch ex As Exception
