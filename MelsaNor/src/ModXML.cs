@@ -1,11 +1,9 @@
 using System;
 using Microsoft.VisualBasic;
-using System.IO;
 using System.Text;
 using System.Windows.Forms;
 using System.Xml;
 using Microsoft.VisualBasic.CompilerServices;
-using System.Resources;
 
 namespace MelsaNor
 {
@@ -28,9 +26,7 @@ namespace MelsaNor
         public static void LoadXML()
         {
             XmlTextReader Xmlreader = null;
-            bool p_Err;
-            string l_File =  ModGeneral.CurrDriveLetter + ModGeneral.CurrProgFolder + "\\ProgramInit.xml";
-            p_Err = false;
+            string l_File = ModGeneral.CurrDriveLetter + ModGeneral.CurrProgFolder + "\\ProgramInit.xml";
 
             // Resetting to one empty slot means a missing or unreadable file yields an empty list.
             l_ProgramPos = 0;
@@ -38,7 +34,7 @@ namespace MelsaNor
             l_ProgramPath = new string[l_ProgramPos + 1];
             l_ProgramAuto = new string[l_ProgramPos + 1];
 
-            if (ModGeneral.FileExists(l_File) == true)
+            if (ModGeneral.FileExists(l_File))
             {
 
                 try
@@ -51,7 +47,7 @@ namespace MelsaNor
                     Xmlreader.Read();
                     Xmlreader.Read();
 
-                    while (Xmlreader.EOF == false)
+                    while (!Xmlreader.EOF)
                     {
                         Application.DoEvents();
                         Xmlreader.Read();
@@ -62,34 +58,31 @@ namespace MelsaNor
                             break;
                         }
 
-                        string l_ProgAuto;
-                        string l_ProgFallName = Xmlreader.GetAttribute("Name");
+                        string l_ProgName = Xmlreader.GetAttribute("Name");
                         Xmlreader.Read();
 
-                        string l_ProgFullPath = "";
                         // ProgramPath must come before AutoLaunch. Any other order or an extra
                         // element throws and ends loading.
-                        l_ProgFullPath = Xmlreader.ReadElementString("ProgramPath");
-                        l_ProgAuto = "0";
-                        l_ProgAuto = Xmlreader.ReadElementString("AutoLaunch");
-                        
+                        string l_ProgFullPath = Xmlreader.ReadElementString("ProgramPath");
+                        string l_ProgAuto = Xmlreader.ReadElementString("AutoLaunch");
+
                         l_ProgFullPath = Strings.Trim(l_ProgFullPath);
 
                         // Ensures a trailing backslash so the info file name can be appended
                         // directly. For example, "Apps\Foo" becomes "Apps\Foo\".
-                        if (StringType.StrCmp(Strings.Right(l_ProgFullPath, 1), "\\", false) != 0)
+                        if (Strings.Right(l_ProgFullPath, 1) != "\\")
                              l_ProgFullPath = l_ProgFullPath + "\\";
 
                         // Only programs whose ProgramInfo.xml exists on the current drive are
                         // kept. Others are dropped and vanish on the next save.
-                        if (ModGeneral.FileExists( ModGeneral.CurrDriveLetter + l_ProgFullPath + "ProgramInfo.xml") == true) {
+                        if (ModGeneral.FileExists(ModGeneral.CurrDriveLetter + l_ProgFullPath + "ProgramInfo.xml")) {
                             l_ProgramPos = l_ProgramPos + 1;
                             
-                            l_ProgramName = (string[])Utils.CopyArray((Array)l_ProgramName, new string[l_ProgramPos + 1]);
-                            l_ProgramPath = (string[])Utils.CopyArray((Array)l_ProgramPath, new string[l_ProgramPos + 1]);
-                            l_ProgramAuto = (string[])Utils.CopyArray((Array)l_ProgramAuto, new string[l_ProgramPos + 1]);
+                            Array.Resize(ref l_ProgramName, l_ProgramPos + 1);
+                            Array.Resize(ref l_ProgramPath, l_ProgramPos + 1);
+                            Array.Resize(ref l_ProgramAuto, l_ProgramPos + 1);
                             
-                            l_ProgramName[l_ProgramPos] = l_ProgFallName;
+                            l_ProgramName[l_ProgramPos] = l_ProgName;
                             l_ProgramPath[l_ProgramPos] = l_ProgFullPath;
                             l_ProgramAuto[l_ProgramPos] = l_ProgAuto;
                         }
@@ -97,14 +90,9 @@ namespace MelsaNor
                     }
                     
                 }
-                catch (System.Exception excep)
+                catch (Exception)
                 {
-                    ProjectData.SetProjectError(excep);
-                    System.Exception ex = excep;
                     // Entries read before the error stay in the arrays.
-                    p_Err = true;
-
-                    ProjectData.ClearProjectError();
                 }
 
                 Xmlreader.Close();
@@ -122,7 +110,7 @@ namespace MelsaNor
 
             if (l_ProgramPos > 0)
             {
-                XmlTextWriter myXmlTextWriter = new XmlTextWriter( ModGeneral.CurrDriveLetter + ModGeneral.CurrProgFolder + "\\ProgramInit.xml", new UTF8Encoding());
+                XmlTextWriter myXmlTextWriter = new XmlTextWriter(ModGeneral.CurrDriveLetter + ModGeneral.CurrProgFolder + "\\ProgramInit.xml", new UTF8Encoding());
 
                 myXmlTextWriter.Formatting = Formatting.Indented;
                 myXmlTextWriter.Indentation = 4;
@@ -131,10 +119,7 @@ namespace MelsaNor
 
                 myXmlTextWriter.WriteStartElement("Programs");
 
-                int i;
-                var loopTo = l_ProgramPos;
-
-                for (i = 1; i <= loopTo; i++)
+                for (int i = 1; i <= l_ProgramPos; i++)
                 {
                     Application.DoEvents();
                     myXmlTextWriter.WriteStartElement("Program");

@@ -25,7 +25,7 @@ namespace MelsaNor
             {
                 Load999String = "";
 
-                if (ModGeneral.FileExists(sFileName) == true)
+                if (ModGeneral.FileExists(sFileName))
                 {
                     ResXResourceReader res1 = new ResXResourceReader(sFileName);
                     IDictionaryEnumerator enumDict1 = res1.GetEnumerator();
@@ -35,23 +35,20 @@ namespace MelsaNor
                         DictionaryEntry dictEntry = (DictionaryEntry)(enumDict1.Current);
 
                         // Keys are trimmed before comparing, so " 999 " also matches.
-                        if (StringType.StrCmp(Strings.Trim(dictEntry.Key.ToString()), "999", false) == 0)
+                        if (Strings.Trim(dictEntry.Key.ToString()) == "999")
                         {
-                            sLoadString1 = StringType.FromObject(dictEntry.Value);
+                            sLoadString1 = Conversions.ToString(dictEntry.Value);
                             break;
                         }
                     }
 
                     Load999String = sLoadString1;
                     res1.Close();
-                    res1 = null;
                 }
 
             }
-            catch (System.Exception excep)
+            catch (System.Exception)
             {
-                ProjectData.SetProjectError(excep);
-                ProjectData.ClearProjectError();
             }
 
             return Load999String;
@@ -71,7 +68,7 @@ namespace MelsaNor
                 // folder.
                 string langSetfile = Application.StartupPath + "\\langfile" + ModGeneral.szLangid + ".resx";
 
-                if (ModGeneral.FileExists(langSetfile) == true)
+                if (ModGeneral.FileExists(langSetfile))
                 {
 
                     ResLangfile = new ResXResourceReader(langSetfile);
@@ -80,14 +77,9 @@ namespace MelsaNor
                 }
 
             }
-            catch (System.Exception excep)
+            catch (System.Exception)
             {
-                ProjectData.SetProjectError(excep);
-                System.Exception ex = excep;
-
                 ModGeneral.ll_HandleA = 0;
-
-                ProjectData.ClearProjectError();
             }
         }
 
@@ -103,10 +95,8 @@ namespace MelsaNor
                 ResLangfile = null;
 
             }
-            catch (System.Exception excep)
+            catch (System.Exception)
             {
-                ProjectData.SetProjectError(excep);
-                ProjectData.ClearProjectError();
             }
         }
 
@@ -135,9 +125,9 @@ namespace MelsaNor
                     {
                         DictionaryEntry dictEntry = (DictionaryEntry)(enumDict1.Current);
 
-                        if (StringType.StrCmp(Strings.Trim(dictEntry.Key.ToString()), StringType.FromInteger(pl_ResID), false) == 0)
+                        if (Strings.Trim(dictEntry.Key.ToString()) == pl_ResID.ToString())
                         {
-                            sLoadString1 = StringType.FromObject(dictEntry.Value);
+                            sLoadString1 = Conversions.ToString(dictEntry.Value);
                             break;
                         }
                     }
@@ -151,12 +141,8 @@ namespace MelsaNor
                 }
 
             }
-            catch (System.Exception excep)
+            catch (System.Exception)
             {
-                ProjectData.SetProjectError(excep);
-                System.Exception ex = excep;
-
-                ProjectData.ClearProjectError();
             }
 
             return LoadAString;
