@@ -35,7 +35,6 @@ Module ModGeneral
     Public boolProgress As Boolean = False
 
     Public szCharset As String
-    Private AddFolder_Path As String = ""
     Public szUserName As String
     Public mypass As String
     Public boolTrial As Boolean
@@ -57,12 +56,10 @@ Module ModGeneral
     ''' and trial checks it wipes the tab-separated paths from the command line.
     ''' </summary>
     Sub Main()
-        Dim FullPath As String
         Try
             If PrevInstance() Then
                 MsgBox("Application already found running on the system. It may be running on the background. Please make sure you close the application before launching another instance again.", vbCritical, "Error")
             Else
-                Dim fso2 As String
                 CheckINI()
                 szLangid = GetLanguage()
                 szCharset = GetCharset()
@@ -76,10 +73,9 @@ Module ModGeneral
                 'load resource files dll
                 InitLibraryA()
 
-                fso2 = Application.ExecutablePath
                 ' Removes the executable path (case-insensitive) and every quote, leaving the
                 ' tab-separated list of paths passed in.
-                szCommandLine = Trim(Replace(Environment.CommandLine, fso2, "", 1, , vbTextCompare))
+                szCommandLine = Trim(Replace(Environment.CommandLine, Application.ExecutablePath, "", 1, , vbTextCompare))
                 szCommandLine = Replace(szCommandLine, """", "", 1, , vbTextCompare)
                 If szCommandLine = "" Then
                     MsgBox(LoadAString(519), vbCritical + vbOKOnly, LoadAString(301))
@@ -99,8 +95,6 @@ Module ModGeneral
                 ' Keeps the splash form visible for two seconds before continuing.
                 System.Threading.Thread.Sleep(2000)
                 frmProgress.Close()
-
-                FullPath = Application.StartupPath & "\myshredder.exe"
 
                 If IsFullVersion() Then
                     ConfirmShred()
@@ -178,14 +172,13 @@ Module ModGeneral
     Function DigestStrToHexStr(ByVal SourceString As String) As String
 
         Dim HexByte As Byte
-        Dim DigestBytes() As Byte
         Dim bvByteSource() As Byte
         Dim Ret As String
 
         bvByteSource = System.Text.Encoding.Default.GetBytes(SourceString)
 
         Dim Md5Svc As New System.Security.Cryptography.MD5CryptoServiceProvider
-        DigestBytes = Md5Svc.TransformFinalBlock(bvByteSource, 0, bvByteSource.Length)
+        Md5Svc.TransformFinalBlock(bvByteSource, 0, bvByteSource.Length)
 
         For Each HexByte In Md5Svc.Hash
             Ret = Ret & Convert.ToString(HexByte, 16).PadLeft(2, "0")
@@ -234,7 +227,6 @@ Module ModGeneral
     ''' </summary>
     Public Function STWipe(ByVal filename As String) As Boolean
         If FileExists(filename) Then
-            Dim myWipe As New CSWipe1.Class1
             If CSWipe1.Class1.Wipe(filename) Then
                 If FileExists(filename) Then
                     STWipe = False
@@ -339,7 +331,7 @@ Module ModGeneral
     ''' </summary>
     Public Sub Check_Process(ByVal filename As String)
 
-        Dim procList() As Process = Process.GetProcesses(Environment.MachineName.ToString)
+        Dim procList() As Process = Process.GetProcesses(Environment.MachineName)
 
         For i As Integer = 0 To UBound(procList)
             If Trim(filename) = Trim(procList(i).ProcessName.ToUpper) Then
@@ -422,7 +414,7 @@ Module ModGeneral
         Dim Odata As Boolean = False
 
         System.Windows.Forms.Application.DoEvents()
-        Dim procList() As Process = Process.GetProcesses(Environment.MachineName.ToString)
+        Dim procList() As Process = Process.GetProcesses(Environment.MachineName)
         System.Windows.Forms.Application.DoEvents()
 
 
@@ -466,33 +458,32 @@ Module ModGeneral
             System.Threading.Thread.Sleep(1000)
             System.Windows.Forms.Application.DoEvents()
 
-            Dim IS_Folder_Path As Long
+            Dim lLastItem As Long
 
             Dim lstitem As String
             ' With one entry only index 0 is read; with more, the piece after the last tab is
             ' skipped.
             szList = szCommandLine.Split(vbTab)
             If UBound(szList) = 0 Then
-                IS_Folder_Path = 0
+                lLastItem = 0
             Else
-                IS_Folder_Path = UBound(szList) - 1
+                lLastItem = UBound(szList) - 1
             End If
-            For I = 0 To IS_Folder_Path
+            For I = 0 To lLastItem
                 lstitem = Trim(szList(I))
 
-                AddFolder_Path = lstitem
-                If FileExists(AddFolder_Path) Then
-                    STWipe(AddFolder_Path)
+                If FileExists(lstitem) Then
+                    STWipe(lstitem)
                 Else
-                    If FolderExists(AddFolder_Path) Then
-                        RecurseDir(AddFolder_Path)
+                    If FolderExists(lstitem) Then
+                        RecurseDir(lstitem)
                     End If
                 End If
             Next I
 
             ' Tells the progress dialog's timer to close it.
             boolProgress = True
-            MsgBox(Replace(LoadAString(505), "%username", szUserName, 1, , vbTextCompare), 64, LoadAString(305))
+            MsgBox(Replace(LoadAString(505), "%username", szUserName, 1, , vbTextCompare), vbInformation, LoadAString(305))
             System.Windows.Forms.Application.Exit()
 
         Catch ex As Exception
@@ -536,7 +527,7 @@ Module ModGeneral
         Next
 
         If TotalInputSize > 1048576 Then
-            MsgBox("This trial version has a limitation of file(s)/folder(s) size under 1MB.", 64, "Info")
+            MsgBox("This trial version has a limitation of file(s)/folder(s) size under 1MB.", vbInformation, "Info")
             overLimitSize = True
         Else
         End If
@@ -549,8 +540,8 @@ Module ModGeneral
     ''' </summary>
     Function IsProgramFolder(ByVal FileName As String) As Boolean
 
-        Dim lSpecialfolder As New Integer
-        lSpecialfolder = Len(UCase(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)))
+        Dim lSpecialfolder As Integer
+        lSpecialfolder = Len(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles))
 
         If lSpecialfolder > 0 And UCase(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)) = Left(UCase(FileName), lSpecialfolder) Then
             IsProgramFolder = True
@@ -564,8 +555,8 @@ Module ModGeneral
     ''' </summary>
     Function IsWindowFolder(ByVal FileName As String) As Boolean
 
-        Dim lSpecialfolder As New Integer
-        lSpecialfolder = Len(UCase(Environment.GetEnvironmentVariable("WINDIR")))
+        Dim lSpecialfolder As Integer
+        lSpecialfolder = Len(Environment.GetEnvironmentVariable("WINDIR"))
 
         If lSpecialfolder > 0 And UCase(Environment.GetEnvironmentVariable("WINDIR")) = Left(UCase(FileName), lSpecialfolder) Then
             IsWindowFolder = True
