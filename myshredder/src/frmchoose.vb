@@ -25,7 +25,6 @@ Public Class frmchoose
             Dim files() As String
             files = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
-            listview_item = New System.Windows.Forms.ListViewItem
             Application.DoEvents()
 
             ' A refused entry ends the loop, but entries already added from the same drop stay in
@@ -34,7 +33,7 @@ Public Class frmchoose
                 strFile = files(j)
                 ' Dropped names are cut at the first Chr(0), so only the text before it is checked
                 ' and listed.
-                i = InStr(1, strFile, Chr(0), 1)
+                i = InStr(1, strFile, Chr(0), CompareMethod.Text)
                 If i > 0 Then strFile = Microsoft.VisualBasic.Left(strFile, i - 1)
                 If IsWindowFolder(strFile) Or IsProgramFolder(strFile) Then
                     MsgBox(LoadAString(516), vbExclamation + vbOKOnly, "Warning")
@@ -89,7 +88,6 @@ L0:
 
 
     Private Sub btnShred_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShred.Click
-        Dim szfilelist() As String
         Dim i As Short
         Dim nFileSize As Long
         Dim nTotalSize As Long
@@ -127,7 +125,6 @@ L0:
                 Next i
             Next
         End If
-        ReDim Preserve szfilelist(0)
 
 
         'check file size in trial mode
@@ -194,7 +191,6 @@ L0:
                         If boolCancel Then GoTo ShredDone
                     End If
                 ElseIf FolderExists(filename) Then
-                    ReDim Preserve szfilelist(0)
                     ModGeneral.RecurseDir(filename)
                     ' The folder entry is removed once RecurseDir returns; its result is not
                     ' checked.
@@ -232,7 +228,7 @@ ShredDone:
     End Sub
 
     Private Sub cmdAddFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddFile.Click
-        Dim listview_item As New System.Windows.Forms.ListViewItem
+        Dim listview_item As System.Windows.Forms.ListViewItem
         Dim OpenFileDialog1 As New OpenFileDialog
         Dim filename As String
         With OpenFileDialog1
@@ -268,7 +264,7 @@ ShredDone:
     End Sub
 
     Private Sub cmdAddFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddFolder.Click
-        Dim listview_item As New System.Windows.Forms.ListViewItem
+        Dim listview_item As System.Windows.Forms.ListViewItem
 
         Dim folderDlg As New FolderBrowserDialog
         With folderDlg
@@ -586,11 +582,11 @@ ShredDone:
         Dim version As String() = strInstalledVersion.Split(".")
 
         If version.GetUpperBound(0) < 3 Then
-            MsgBox("File version number error!!.", 16, "MelsaNor")
+            MsgBox("File version number error!!.", vbCritical, "MelsaNor")
             Exit Sub
         End If
 
-        Dim strRequest As String = "appid=MS&version=" & version(0) & "." & version(1) & "." & version(2)
+        Dim strRequest As String = "appid=" & APPID & "&version=" & version(0) & "." & version(1) & "." & version(2)
         Dim strUrl As String = LoadResString(1001)
         Dim strWebsite As String = LoadResString(1005)
         Dim szResultCode As String = ""
@@ -622,14 +618,14 @@ ShredDone:
             If strParseResult = "1" Then
                 MsgBox(Replace(LoadLicString(513), "%s", LoadResString(998), 1, -1, CompareMethod.Text), MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, g_strTitle)
             Else
-                Dim frmScan As New frmcheckupdate
-                frmScan.lbdesc.Text = Replace(LoadLicString(514), "%s", LoadResString(998), 1, -1, CompareMethod.Text)
-                frmScan.lburl.Text = strWebsite
-                frmScan.Show()
+                Dim frmUpdate As New frmcheckupdate
+                frmUpdate.lbdesc.Text = Replace(LoadLicString(514), "%s", LoadResString(998), 1, -1, CompareMethod.Text)
+                frmUpdate.lburl.Text = strWebsite
+                frmUpdate.Show()
             End If
         Else
             'server reply failed
-            MsgBox("Failure connecting to internet or webserver. HTTP response code: " & szResultCode, 16, "Error")
+            MsgBox("Failure connecting to internet or webserver. HTTP response code: " & szResultCode, vbCritical, "Error")
         End If
 
         Cursor = Cursors.Default
@@ -648,8 +644,8 @@ ShredDone:
 
         If Trim(StrIn) = "" Then Exit Sub
 
-        A = InStr(StrIn, "<status>", 0)
-        B = InStr(StrIn, "</status>", 0)
+        A = InStr(StrIn, "<status>", CompareMethod.Binary)
+        B = InStr(StrIn, "</status>", CompareMethod.Binary)
         If A > 0 And B > A Then strResult = Mid(StrIn, A + 8, (B - A - 8))
 
 L0:
@@ -691,7 +687,7 @@ L0:
     Private Function IsWindowFolder(ByVal FileName As String) As Boolean
         Dim pos As Integer
 
-        pos = Len(UCase(System.Environment.GetEnvironmentVariable("WINDIR")))
+        pos = Len(System.Environment.GetEnvironmentVariable("WINDIR"))
         If pos > 0 And UCase(System.Environment.GetEnvironmentVariable("WINDIR")) = Microsoft.VisualBasic.Left(UCase(FileName), pos) Then
             Return (True)
         End If
@@ -704,7 +700,7 @@ L0:
     Private Function IsProgramFolder(ByVal FileName As String) As Boolean
         Dim pos As Integer
 
-        pos = Len(UCase(System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)))
+        pos = Len(System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles))
         If pos > 0 And UCase(System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)) = Microsoft.VisualBasic.Left(UCase(FileName), pos) Then
             Return (True)
         End If
