@@ -38,10 +38,7 @@ Module Module1
             sCheckLic = sAppDir & "STChkMyShredderLic.exe"
             fi = New FileInfo(sCheckLic)
             If fi.Exists Then
-                Dim CurrentUser As RegistryKey = Microsoft.Win32.Registry.CurrentUser
-                Dim regRun As  _
-                  RegistryKey = CurrentUser.CreateSubKey( _
-                      "Software\Microsoft\Windows\CurrentVersion\Run")
+                Dim regRun As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
                 ' The value name is fixed, so rerunning overwrites this entry.
                 regRun.SetValue("STChkMyShredderLic", sCheckLic)
                 regRun.Close()
