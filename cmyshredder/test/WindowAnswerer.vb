@@ -24,7 +24,14 @@ Public Class WindowAnswerer
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
         Timer1.Stop()
-        Dim forms As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
+        Dim forms As List(Of Form)
+        Try
+            forms = Application.OpenForms.Cast(Of Form)().ToList()
+        Catch ex As InvalidOperationException
+            ' Another thread's window opened or closed meanwhile: looked at on the next tick.
+            Timer1.Start()
+            Return
+        End Try
         ' As a user would, waits up to two seconds while another thread's window, such as the
         ' progress dialog, is up.
         If forms.Any(Function(f) f.InvokeRequired AndAlso f.Visible) AndAlso waited < 20 Then
