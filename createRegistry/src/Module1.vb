@@ -28,8 +28,6 @@ Module Module1
             fi = New FileInfo(sShredder)
             If fi.Exists Then
                 RegKey = Registry.LocalMachine.CreateSubKey("Software\MelsaNorRC")
-                RegKey.Close()
-                RegKey = Registry.LocalMachine.OpenSubKey("Software\MelsaNorRC", True)
                 RegKey.SetValue("ShredFile", sShredder)
                 RegKey.Close()
             End If
